@@ -7,6 +7,8 @@ Public Class FormMain
     Public Sub New()
         ' 调用 InitializeComponent
         InitializeComponent()
+        ' 启动目录中没有配置文件时，新建默认的Setting.xml
+        If Not File.Exists(Application.StartupPath & "\Setting.xml") Then BuildNewConfigXmlFile(Application.StartupPath & "\Setting.xml")
         SetDataGridView(0)
         ' The logo is fetched off the UI thread so startup does not wait on the network. Any
         ' failure keeps the designer image.
