@@ -86,6 +86,24 @@ Module 模块8_读写xml
 
     End Function
 
+    Function AddIcoAddressToXml(ByVal icoPath As String) As Boolean  '添加用户图标地址，ReadIcoAddressFromXml按<url>读取
+        Try
+            Dim XmlAddress As String = System.Windows.Forms.Application.StartupPath & "\User.xml"
+            If System.IO.File.Exists(XmlAddress) = False Then BuildNewXmlFile(XmlAddress)
+            Dim domDoc As New XmlDocument()
+            domDoc.XmlResolver = Nothing
+            domDoc.Load(XmlAddress)
+            Dim xe As XmlElement = domDoc.CreateElement("url")
+            xe.InnerText = icoPath
+            domDoc.DocumentElement.AppendChild(xe)
+            domDoc.Save(XmlAddress)
+            AddIcoAddressToXml = True
+        Catch ex As Exception
+            MsgBox("系统在执行AddIcoAddressToXml()函数时出现错误，原因如下：" & vbCrLf & ex.Message, vbExclamation + vbOKOnly, "错误")
+            AddIcoAddressToXml = False
+        End Try
+    End Function
+
     Function ReadIcoAddressFromXml() As Microsoft.VisualBasic.Collection
         Dim ico_All, ico_New As New Collection
         Try
