@@ -75,6 +75,6 @@ Module Driver
 
     '测试数据文件
     Function Data(ByVal name As String) As String
-        Return IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Driver).Assembly.Location), "data", name)
+        Return IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Driver).Assembly.CodeBase).LocalPath), "data", name)
     End Function
 End Module
