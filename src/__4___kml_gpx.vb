@@ -204,8 +204,8 @@ Module 模块4_读取kml和gpx
                     For i = 0 To UBound(objArray)
 
                         r1.number = r.number
-                        r1.latitude = Split(objArray(i), ",")(0)
-                        r1.longitude = Split(objArray(i), ",")(1)
+                        r1.latitude = Split(objArray(i), ",")(1)
+                        r1.longitude = Split(objArray(i), ",")(0)
                         r1.elevation = Split(objArray(i), ",")(2)
                         r1.description = r.description
                         clt.Add(r1)
@@ -223,8 +223,8 @@ Module 模块4_读取kml和gpx
 
                     objArray = r.annotation
                     r1.number = r.number
-                    r1.latitude = Split(objArray, ",")(0)
-                    r1.longitude = Split(objArray, ",")(1)
+                    r1.latitude = Split(objArray, ",")(1)
+                    r1.longitude = Split(objArray, ",")(0)
                     r1.elevation = Split(objArray, ",")(2)
                     r1.description = r.description
                     clt.Add(r1)
