@@ -13,7 +13,7 @@ Module Driver
 
     '运行action；期间的文件对话框以answer为文件名（Nothing为取消），颜色对话框以answer为颜色，
     '消息框以reply应答。返回各消息框的文字。
-    Function Run(ByVal action As Action, Optional ByVal answer As Object = Nothing, Optional ByVal reply As DialogResult = DialogResult.Yes) As List(Of String)
+    Function Run(ByVal action As Action, Optional ByVal answer As Object = Nothing, Optional ByVal reply As DialogResult = DialogResult.No) As List(Of String)
         Dim messages As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
@@ -22,8 +22,13 @@ Module Driver
                     If Not frm.Modal Then Continue For
                     Dim owner As Object = Field(frm, "owner")
                     If TypeOf owner Is FileDialog Then
-                        If answer IsNot Nothing Then owner.FileName = answer
-                        frm.DialogResult = If(answer Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                        If answer Is Nothing Then
+                            frm.DialogResult = DialogResult.Cancel
+                        Else
+                            '如同用户输入文件名后点击"打开"或"保存"
+                            Field(owner, "fileNameComboBox").Text = answer
+                            Field(owner, "openSaveButton").PerformClick()
+                        End If
                     ElseIf TypeOf owner Is ColorDialog Then
                         owner.Color = answer
                         frm.DialogResult = DialogResult.OK
@@ -42,8 +47,10 @@ Module Driver
         Return messages
     End Function
 
+    'Mono的对话框窗体及FileDialog的私有字段
     Private Function Field(ByVal obj As Object, ByVal name As String) As Object
-        Dim fi As FieldInfo = obj.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim type As Type = If(TypeOf obj Is FileDialog, GetType(FileDialog), obj.GetType())
+        Dim fi As FieldInfo = type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
         Return If(fi Is Nothing, Nothing, fi.GetValue(obj))
     End Function
 
@@ -63,6 +70,15 @@ Module Driver
         Next
         Return rows
     End Function
+
+    '点击主窗口上的控件
+    Sub Click(ByVal name As String)
+        Click(Main.Controls.Find(name, True)(0))
+    End Sub
+
+    Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
 
     '临时目录中的文件路径
     Function TempFile(ByVal name As String) As String

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class FormColorTests
     Private ReadOnly SettingFile As String = Application.StartupPath & "/Setting.xml"
 
@@ -16,7 +14,7 @@ Public Class FormColorTests
         Try
             Dim form As FormColor = OpenFormColor()
             '点击标签常态颜色的色块，在颜色对话框中选择颜色
-            Run(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.Label6, {EventArgs.Empty}), Color.FromArgb(&H12, &H34, &H56))
+            Run(Sub() Click(form.Label6), Color.FromArgb(&H12, &H34, &H56))
             form.ComboBox3.SelectedItem = "相对于地面"
             form.ComboBox1.SelectedIndex = 4
             Assert.Equal({"恭喜，设置保存完毕！"}, Run(Sub() form.Button2.PerformClick()))

@@ -12,12 +12,13 @@ Public Class OpenXlsTests
     End Sub
 
     <Fact>
-    Public Sub MissingXlsIsReportedByTheCallersCatch()
+    Public Sub BrokenXlsIsReportedByTheCallersCatch()
         Main.Show()
-        Dim missing As String = TempFile("不存在.xls")
-        Dim messages As List(Of String) = Run(Sub() Main.Button1.PerformClick(), missing)
+        Dim broken As String = TempFile("坏.xls")
+        IO.File.WriteAllText(broken, "不是Excel文件")
+        Dim messages As List(Of String) = Run(Sub() Main.Button1.PerformClick(), broken)
         Assert.Equal(2, messages.Count)
-        Assert.Contains(missing, messages(0))
+        Assert.StartsWith("系统在执行SetDataGridView()函数时出现错误", messages(0))
         Assert.StartsWith("系统在执行数据处理时出现错误", messages(1))
     End Sub
 End Class
