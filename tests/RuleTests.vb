@@ -13,7 +13,7 @@ Public Class RuleTests
     End Sub
 
     Private Function Row(ByVal number As String, Optional ByVal latitude As String = "", Optional ByVal longitude As String = "") As zb_old
-        Dim zb As zb_old
+        Dim zb As New zb_old
         zb.number = number
         zb.latitude = latitude
         zb.longitude = longitude
