@@ -89,7 +89,6 @@ Module 模块8_读写xml
     Function AddIcoAddressToXml(ByVal icoPath As String) As Boolean  '添加用户图标地址，ReadIcoAddressFromXml按<url>读取
         Try
             Dim XmlAddress As String = System.Windows.Forms.Application.StartupPath & "\User.xml"
-            If System.IO.File.Exists(XmlAddress) = False Then BuildNewXmlFile(XmlAddress)
             Dim domDoc As New XmlDocument()
             domDoc.XmlResolver = Nothing
             domDoc.Load(XmlAddress)

@@ -54,6 +54,7 @@ Namespace Global.System.Data.OleDb
             End Using
         End Sub
 
+        '工作簿在Open中已读完并关闭
         Public Sub Close()
         End Sub
 
