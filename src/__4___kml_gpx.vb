@@ -128,6 +128,7 @@ Module 模块4_读取kml和gpx
             ' Nothing and reading stops with the error message.
             Dim nodes As Xml.XmlNodeList = xmlDocument.DocumentElement.SelectNodes(".//m:wpt", ns)
             For Each selectedNode As Xml.XmlNode In nodes
+                r = Nothing  '每个点重新取值，缺少的ele、name、desc留空
                 '获得坐标
                 r.latitude = selectedNode.Attributes.GetNamedItem("lat").InnerText
                 r.longitude = selectedNode.Attributes.GetNamedItem("lon").InnerText
@@ -151,6 +152,7 @@ Module 模块4_读取kml和gpx
                 Dim children As Xml.XmlNodeList = selectedNode.ChildNodes
                 For Each item As Xml.XmlNode In children
                     If item.Name = "rtept" Then
+                        r = Nothing  '每个点重新取值，缺少的ele、name、desc留空
                         '获得坐标
                         r.latitude = item.Attributes.GetNamedItem("lat").InnerText
                         r.longitude = item.Attributes.GetNamedItem("lon").InnerText

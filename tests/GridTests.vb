@@ -5,7 +5,7 @@ Public Class GridTests
         FillGrid()
         Assert.Equal({"文件读取完毕！"}, Run(Sub() Click("Button1"), Data("points.gpx")))
         '每条航线之后一个空行
-        Assert.Equal({"W1|39.9|116.4|50|点一", "W2|39.8|116.5|60|点二", "R1|30.1|114.1|5|线一", "R2|30.2|114.2|6|线二", "||||"}, GridRows())
+        Assert.Equal({"W1|39.9|116.4|50|点一", "W2|39.8|116.5||", "R1|30.1|114.1|5|线一", "R2|30.2|114.2|6|线二", "||||"}, GridRows())
     End Sub
 
     <Fact>
