@@ -50,6 +50,7 @@ Module 模块4_读取kml和gpx
             ns.AddNamespace("m", name)
             Dim nodes As Xml.XmlNodeList = xmlDocument.DocumentElement.SelectNodes(".//m:Placemark", ns)
             For Each selectedNode As Xml.XmlNode In nodes
+                r = Nothing  '每个地标重新取值，缺少的name、description留空
                 Dim coordNode As Xml.XmlNode
                 Dim item As Xml.XmlNode
                 Dim children As Xml.XmlNodeList = selectedNode.ChildNodes
