@@ -12,6 +12,8 @@ Public Class FormMain
         SetDataGridView(0)
         ' The logo is fetched off the UI thread so startup does not wait on the network. Any
         ' failure keeps the designer image.
+        ' 先建立窗口句柄，下载线程才能经Invoke回到界面线程设置图片
+        Dim hWnd As IntPtr = Me.Handle
         Dim objThread As New Thread(AddressOf Me.BackgroundProcess)
         objThread.Start()
     End Sub
@@ -112,8 +114,10 @@ Public Class FormMain
                 coordCut = CutKmlCoordCollection(coord)
 
                 With Me.DataGridView1
-                    ' Rows.Clear and Rows.Add only work on an unbound grid, so after an xls load,
-                    ' clearing the page must come first.
+                    ' Rows.Clear and Rows.Add only work on an unbound grid, so an xls load is unbound
+                    ' first, and SetDataGridView re-adds the columns that unbinding drops.
+                    .DataSource = Nothing
+                    SetDataGridView(0)
                     .Rows.Clear()
                     Dim korder As Integer = 1
                     ' Members are Object and are read late-bound. Any member without number,
@@ -145,6 +149,8 @@ Public Class FormMain
                         "4、如果经过上述检查仍未能解决您的问题，则请参阅本软件的详细说明文档以解决该问题。", MsgBoxStyle.Information, "失败")
                 Else
                     With Me.DataGridView1
+                        .DataSource = Nothing  '解除xls的数据绑定
+                        SetDataGridView(0)
                         .Rows.Clear()
                         Dim korder As Integer = 1
                         For Each coordMember In coord
@@ -199,6 +205,7 @@ Public Class FormMain
             mydataTable = ds.Tables(0)
             Return mydataTable
         Catch ex As Exception
+            myConn.Close()  '出错时也关闭连接
             MsgBox("系统在执行SetDataGridView()函数时出现错误，原因如下：" + ControlChars.CrLf + ex.Message, MsgBoxStyle.Exclamation, "错误")
             ' Button1_Click reads Rows from this result without a check, so a Nothing here throws
             ' there and is reported by its Catch.
@@ -277,7 +284,7 @@ Public Class FormMain
             Dim resGIF As WebResponse = reqGIF.GetResponse()
             Dim stream_resGIF As System.IO.Stream = resGIF.GetResponseStream()
             Dim bmpGif As New Bitmap(stream_resGIF)
-            Me.PictureBox1.Image = bmpGif
+            Me.Invoke(New MethodInvoker(Sub() Me.PictureBox1.Image = bmpGif))  '控件只在界面线程中修改
         Catch ex As Exception
         End Try
     End Sub

@@ -19,8 +19,9 @@ Module 模块1_数据处理
             Dim i As Integer
             Dim strName, strSuffix, strTitle As String
             Dim bSuffix, fSuffix As Object
-            ' Polygons are only written as KML, so GPX is not offered for type 5.
-            If DealType <> 5 Then
+            ' Polygons and the point-line-polygon file are only written as KML, so GPX is not
+            ' offered for types 5 and 6.
+            If DealType < 5 Then
                 FormMain.SaveFileDialog1.Filter = "KML文件(*.kml)|*.kml|GPX文件(*.gpx)|*.gpx"
             Else
                 FormMain.SaveFileDialog1.Filter = "KML文件(*.kml)|*.kml"
@@ -53,7 +54,7 @@ Module 模块1_数据处理
             ' the index -1 and lands in the Catch.
             If UBound(bSuffix) = 0 And UBound(fSuffix) = 0 Then Exit Sub
             strTitle = fSuffix(UBound(fSuffix) - 1)
-            strSuffix = fSuffix(UBound(fSuffix))
+            strSuffix = LCase(fSuffix(UBound(fSuffix)))  '扩展名不分大小写
             With FormMain.DataGridView1
                 ' One or two rows with an empty key cell in the first row are treated as no data
                 ' imported.
@@ -309,7 +310,7 @@ Module 模块1_数据处理
         '度分秒秒显示正则表达式
         Const Const_strDFMS5 As String = "^(-?)(\d{1,3})°(\d{1,2})′(.+)″$"
         '度显示正则表达式
-        Const Const_strDStr As String = "^(-?\d{1,3}\.?\d+?)°$"
+        Const Const_strDStr As String = "^(-?\d{1,3}\.?\d*?)°$"
         '度显示正则表达式
         Const Const_strDStr1 As String = "^(-?\d{1,3})$"
         '度数显示正则表达式

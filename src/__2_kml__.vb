@@ -110,15 +110,15 @@ Module 模块2_kml文件
             clt3.Add("        </Pair>")
             clt3.Add("    </StyleMap>")
 
-            clt3.Add("    <name>" & sFileName & "</name>")
+            clt3.Add("    <name>" & SecurityElement.Escape(sFileName) & "</name>")
 
             ' Only rows that passed the filter above reach this loop. That means number is
             ' non-empty after Trim, and latitude and longitude are neither empty nor exactly "0".
             ' Latitude and longitude are not trimmed or parsed, so "0.0" passes.
             For Each myytCollection In clt2
                 clt3.Add("    <Placemark>")
-                clt3.Add("        <name>" & myytCollection.number & "</name>")
-                clt3.Add("        <description>" & myytCollection.description & "</description>")
+                clt3.Add("        <name>" & SecurityElement.Escape(myytCollection.number) & "</name>")
+                clt3.Add("        <description>" & SecurityElement.Escape(myytCollection.description) & "</description>")
                 clt3.Add("        <styleUrl>#point_num1</styleUrl>")
                 clt3.Add("        <Point>")
                 clt3.Add("            <altitudeMode>" & SettingUser.SeaHeightComboEng & "</altitudeMode>")
@@ -251,7 +251,7 @@ Module 模块2_kml文件
             clt4.Add("        </Pair>")
             clt4.Add("    </StyleMap>")
 
-            clt4.Add("    <name>" & sFileName & "</name>")
+            clt4.Add("    <name>" & SecurityElement.Escape(sFileName) & "</name>")
             '所有点都可以连成线
             For ii = 1 To clt3.Count
                 ht0 = clt3(ii)
@@ -263,7 +263,7 @@ Module 模块2_kml文件
                 clt4.Add("    <Placemark>")
                 clt4.Add("        <name>" & strRouteNumber & "</name>")
                 ' desc is the head row's description, so a line shows only its first point's text.
-                clt4.Add("        <description>" & ht0.desc & "</description>")
+                clt4.Add("        <description>" & SecurityElement.Escape(ht0.desc) & "</description>")
                 clt4.Add("        <styleUrl>#line_num1</styleUrl>")
                 clt4.Add("        <LineString>")
                 clt4.Add("            <altitudeMode>" & SettingUser.SeaHeightComboEng & "</altitudeMode>")
@@ -404,7 +404,7 @@ Module 模块2_kml文件
             clt4.Add("        </Pair>")
             clt4.Add("    </StyleMap>")
 
-            clt4.Add("    <name>" & sFileName & "</name>")
+            clt4.Add("    <name>" & SecurityElement.Escape(sFileName) & "</name>")
             For ii = 1 To clt3.Count
                 ht0 = clt3(ii)
                 strRangeNumber = "Area" & ii
@@ -467,8 +467,8 @@ Module 模块2_kml文件
     Public Sub ALL_KML(ByVal clt1 As Collection, ByVal sRouteName As String, ByVal sFileName As String)
 
         ' Always closes groups through HeadConTail; there is no pBH choice. Writes the points
-        ' first, then the Line placemarks, then the Area placemarks, all built from the same
-        ' closed groups.
+        ' first, then the Line placemarks, then the Area placemarks, the lines and areas built
+        ' from the same closed groups.
         Dim SettingUser As New UserSetting       '模板
         Dim clt2 As New Collection      '存放筛选后的数据
         Dim clt3 As New Collection      '存放头尾相连后的数据
@@ -584,7 +584,7 @@ Module 模块2_kml文件
             clt4.Add("        </Pair>")
             clt4.Add("    </StyleMap>")
 
-            clt4.Add("    <name>" & sFileName & "</name>")
+            clt4.Add("    <name>" & SecurityElement.Escape(sFileName) & "</name>")
 
 
             clt4.Add("    <Style id=" & Chr(34) & "line_color1" & Chr(34) & "> ")
@@ -645,13 +645,13 @@ Module 模块2_kml文件
             clt4.Add("        </Pair>")
             clt4.Add("    </StyleMap>")
 
-            For Each myytCollection1 In clt2
-                ' Blank separator rows added by HeadConTail fail this test and are not written as
-                ' points.
+            ' Points are taken from the rows as given, so the head row that HeadConTail repeats
+            ' is written once; blank separator rows fail this test and are not written as points.
+            For Each myytCollection1 In clt1
                 If myytCollection1.number <> "" And myytCollection1.longitude <> "" And myytCollection1.latitude <> "" Then
                     clt4.Add("    <Placemark>")
-                    clt4.Add("        <name>" & myytCollection1.number & "</name>")
-                    clt4.Add("        <description>" & myytCollection1.description & "</description>")
+                    clt4.Add("        <name>" & SecurityElement.Escape(myytCollection1.number) & "</name>")
+                    clt4.Add("        <description>" & SecurityElement.Escape(myytCollection1.description) & "</description>")
                     clt4.Add("        <styleUrl>#point_num1</styleUrl>")
                     clt4.Add("        <Point>")
                     clt4.Add("            <altitudeMode>" & SettingUser.SeaHeightComboEng & "</altitudeMode>")
@@ -671,7 +671,7 @@ Module 模块2_kml文件
 
                 clt4.Add("    <Placemark>")
                 clt4.Add("        <name>" & strRouteNumber & "</name>")
-                clt4.Add("        <description>" & ht0.desc & "</description>")
+                clt4.Add("        <description>" & SecurityElement.Escape(ht0.desc) & "</description>")
                 clt4.Add("        <styleUrl>#line_num1</styleUrl>")
                 clt4.Add("        <LineString>")
                 clt4.Add("            <altitudeMode>" & SettingUser.SeaHeightComboEng & "</altitudeMode>")
@@ -892,7 +892,8 @@ Module 模块2_kml文件
                 ht0.Constr = Trim(mytCollection.longitude) & "," & Trim(mytCollection.latitude) & "," & Trim(mytCollection.elevation)
                 clt3.Add(ht0)
             Else
-                '计算组数：前一个点为空的有效点是新的一组
+                '计算组数：前一个点为空的有效点是新的一组；首行为空行时第1行不是组头
+                If clt2.Count > 1 AndAlso clt2(1).number = "" Then nCount = 0
                 For ii = 2 To clt2.Count
                     mytCollection = clt2(ii)
                     mytCollection1 = clt2(ii - 1)   '前一个点结构
@@ -906,6 +907,7 @@ Module 模块2_kml文件
                 vTemp = New Object(nCount - 1, 3) {}    '临时数组：头、尾、经纬度组合、节点描述
                 vTemp(0, 0) = 1  '第一组的头
                 ir = 1  '统计可变数组的行数
+                If clt2.Count > 1 AndAlso clt2(1).number = "" Then ir = 0  '首行为空行时，第一组的头由下面找出
                 '先把各组的头找出来
                 For ii = 2 To clt2.Count
                     mytCollection1 = clt2(ii)

@@ -57,8 +57,8 @@ Module 模块3_gpx文件
                     End If
                 End If
 
-                clt2.Add("        <name>" & pData.number & "</name>")
-                clt2.Add("        <desc>" & pData.description & "</desc>")
+                clt2.Add("        <name>" & SecurityElement.Escape(pData.number) & "</name>")
+                clt2.Add("        <desc>" & SecurityElement.Escape(pData.description) & "</desc>")
                 clt2.Add("        <sym>" & UserSetting.GpxText & "</sym>")
 
                 clt2.Add("    </wpt>")
@@ -163,8 +163,8 @@ Module 模块3_gpx文件
                         End If
                     End If
 
-                    clt3.Add("            <name>" & pData.number & "</name>")
-                    clt3.Add("            <desc>" & pData.description & "</desc>")
+                    clt3.Add("            <name>" & SecurityElement.Escape(pData.number) & "</name>")
+                    clt3.Add("            <desc>" & SecurityElement.Escape(pData.description) & "</desc>")
                     clt3.Add("            <sym>" & UserSetting.GpxText & "</sym>")
 
                     clt3.Add("        </rtept>")

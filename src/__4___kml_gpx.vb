@@ -8,12 +8,13 @@ Module 模块4_读取kml和gpx
         Dim xmlDocument As New Xml.XmlDocument
         Dim xmlReaderSettings As New Xml.XmlReaderSettings
         Dim r As zb_old = Nothing
+        Dim xmlReader As Xml.XmlReader = Nothing
 
         Try
 
             xmlReaderSettings.IgnoreWhitespace = False
             xmlReaderSettings.IgnoreComments = True
-            Dim xmlReader As Xml.XmlReader = Xml.XmlReader.Create(path, xmlReaderSettings)
+            xmlReader = Xml.XmlReader.Create(path, xmlReaderSettings)
             xmlDocument.Load(xmlReader)
             Dim xmlRoot As Xml.XmlElement  '父节点
             Dim xmlNode As Xml.XmlNode  ' 获得第一个子节点
@@ -64,16 +65,17 @@ Module 模块4_读取kml和gpx
                             r.description = item.InnerText
                         Case "Point"
                             coordNode = item.SelectSingleNode(".//m:coordinates", ns)
-                            ' Line feeds are removed and outer whitespace is trimmed.
-                            ' CutKmlCoordCollection later splits this text on spaces.
-                            r.annotation = Replace(coordNode.InnerText, vbLf, "").Trim
+                            ' Each run of whitespace (line feeds, indentation) becomes one space and
+                            ' outer whitespace is trimmed. CutKmlCoordCollection later splits this
+                            ' text on spaces.
+                            r.annotation = Text.RegularExpressions.Regex.Replace(coordNode.InnerText, "\s+", " ").Trim
                         Case "LineString"
                             coordNode = item.SelectSingleNode(".//m:coordinates", ns)
-                            r.annotation = Replace(coordNode.InnerText, vbLf, "").Trim
+                            r.annotation = Text.RegularExpressions.Regex.Replace(coordNode.InnerText, "\s+", " ").Trim
                         Case "Polygon"
                             ' Only the outer ring is read, so inner boundaries are ignored.
                             coordNode = item.SelectSingleNode(".//m:outerBoundaryIs/m:LinearRing/m:coordinates", ns)
-                            r.annotation = Replace(coordNode.InnerText, vbLf, "").Trim
+                            r.annotation = Text.RegularExpressions.Regex.Replace(coordNode.InnerText, "\s+", " ").Trim
                     End Select
                 Next
                 cltKml.Add(r)
@@ -82,6 +84,7 @@ Module 模块4_读取kml和gpx
             Return cltKml
 
         Catch ex As Exception
+            If xmlReader IsNot Nothing Then xmlReader.Close()  '出错时也关闭文件
             MsgBox("系统在执行GetKmlCollection()函数时出现错误，原因如下：" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "错误")
             Return Nothing
         End Try
@@ -96,11 +99,12 @@ Module 模块4_读取kml和gpx
         Dim xmlReaderSettings As New Xml.XmlReaderSettings
         Dim r As zb_old = Nothing
         Dim r2 As zb_old = Nothing
+        Dim xmlReader As Xml.XmlReader = Nothing
         Try
 
             xmlReaderSettings.IgnoreWhitespace = False
             xmlReaderSettings.IgnoreComments = True
-            Dim xmlReader As Xml.XmlReader = Xml.XmlReader.Create(path, xmlReaderSettings)
+            xmlReader = Xml.XmlReader.Create(path, xmlReaderSettings)
             xmlDocument.Load(xmlReader)
             Dim xmlRoot As Xml.XmlElement  '父节点
             Dim xmlNode As Xml.XmlNode  ' 获得第一个子节点
@@ -179,6 +183,7 @@ Module 模块4_读取kml和gpx
 
 
         Catch ex As Exception
+            If xmlReader IsNot Nothing Then xmlReader.Close()  '出错时也关闭文件
             MsgBox("系统在执行GetGpxCollection()函数时出现错误，原因如下：" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "错误")
             Return Nothing
         End Try
@@ -209,7 +214,7 @@ Module 模块4_读取kml和gpx
                         r1.number = r.number
                         r1.latitude = Split(objArray(i), ",")(1)
                         r1.longitude = Split(objArray(i), ",")(0)
-                        r1.elevation = Split(objArray(i), ",")(2)
+                        r1.elevation = Split(objArray(i) & ",", ",")(2)  '没有高度时为空
                         r1.description = r.description
                         clt.Add(r1)
                     Next
@@ -228,7 +233,7 @@ Module 模块4_读取kml和gpx
                     r1.number = r.number
                     r1.latitude = Split(objArray, ",")(1)
                     r1.longitude = Split(objArray, ",")(0)
-                    r1.elevation = Split(objArray, ",")(2)
+                    r1.elevation = Split(objArray & ",", ",")(2)
                     r1.description = r.description
                     clt.Add(r1)
 
@@ -325,10 +330,10 @@ Module 模块4_读取kml和gpx
             End With
             '保存文件为utf-8编码
             For Each aa As zb_old In cltKml
-                ' Fields follow the grid columns and are not quoted. Example: P1, 30.5, 114.3 with
-                ' empty elevation and description gives "P1,30.5,114.3,,". An all-empty row gives
-                ' ",,,," and keeps the grouping.
-                clt.Add(String.Concat(aa.number, ",", aa.latitude, ",", aa.longitude, ",", aa.elevation, ",", aa.description))
+                ' Fields follow the grid columns; CsvString quotes a field holding a comma, quote or
+                ' line break. Example: P1, 30.5, 114.3 with empty elevation and description gives
+                ' "P1,30.5,114.3,,". An all-empty row gives ",,,," and keeps the grouping.
+                clt.Add(String.Concat(CsvString(aa.number), ",", CsvString(aa.latitude), ",", CsvString(aa.longitude), ",", CsvString(aa.elevation), ",", CsvString(aa.description)))
             Next
             If WriteUTF8FileClt(clt, path, True) Then
                 MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & path, MsgBoxStyle.Information, "成功")
@@ -342,5 +347,12 @@ Module 模块4_读取kml和gpx
 
     End Sub
 
+    'CSV字段：含逗号、引号或换行时两边加引号，其中的引号写两遍
+    Public Function CsvString(ByVal str1 As String) As String
+        If str1.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & Replace(str1, """", """""") & """"
+        End If
+        Return str1
+    End Function
 
 End Module

@@ -36,9 +36,10 @@ Module 模块8_读写xml
     End Function
     Function GetXML(ByVal nameStr As String, ByVal path As String) As String  '获取xml文件节点的内容为目标文件夹地址
         Dim strGoal As String = Nothing
+        Dim tr As XmlTextReader = Nothing
         Try
             Dim strValue As String = strGoal
-            Dim tr As XmlTextReader = New XmlTextReader(path)
+            tr = New XmlTextReader(path)
             tr.XmlResolver = Nothing
             While (tr.Read)
 
@@ -57,6 +58,7 @@ Module 模块8_读写xml
             tr.Close()
             GetXML = strValue
         Catch e As Exception
+            If tr IsNot Nothing Then tr.Close()  '读取出错时也关闭文件
             GetXML = strGoal
         End Try
     End Function

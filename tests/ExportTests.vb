@@ -4,10 +4,10 @@ Public Class ExportTests
     Private Const A As String = "116.4,39.9,0", B As String = "116.5,39.8,0", C As String = "116.6,39.7,0"
     Private Const D As String = "114.1,30.1,0", E As String = "114.2,30.2,0"
 
-    '两组点，以空行分隔
+    '两组点，以空行分隔；描述中的&和<须转义
     Private Sub FillTwoGroups()
         Main.Show()
-        FillGrid({"P1", "39.9", "116.4"}, {"P2", "39.8", "116.5"}, {"P3", "39.7", "116.6"}, Nothing, {"P4", "30.1", "114.1"}, {"P5", "30.2", "114.2"})
+        FillGrid({"P1", "39.9", "116.4", "", "泉&井<1>"}, {"P2", "39.8", "116.5"}, {"P3", "39.7", "116.6"}, Nothing, {"P4", "30.1", "114.1"}, {"P5", "30.2", "114.2"})
     End Sub
 
     '文件中的各地标（KML的Placemark，GPX的wpt和rte），写为"名称:坐标"
@@ -24,7 +24,7 @@ Public Class ExportTests
             If(x.Name.LocalName = "wpt", latLon(x), String.Join(" ", x.Elements().Where(Function(n) n.Name.LocalName = "rtept").Select(latLon))))
     End Function
 
-    '投影点线面的点取自首尾相连后的各组，每组首点重复写出，故按不重复的地标比较
+    '文件名中的&同样须转义；多边形和点线面只写KML
     <Theory>
     <InlineData("Button3", "kml", New String() {"P1:" & A, "P2:" & B, "P3:" & C, "P4:" & D, "P5:" & E})>
     <InlineData("Button4", "kml", New String() {"Line1:" & A & " " & B & " " & C, "Line2:" & D & " " & E})>
@@ -38,9 +38,10 @@ Public Class ExportTests
     <InlineData("Button4", "gpx", New String() {"Line1:39.9,116.4 39.8,116.5 39.7,116.6", "Line2:30.1,114.1 30.2,114.2"})>
     Public Sub ExportWritesEachGroup(ByVal button As String, ByVal extension As String, ByVal expected As String())
         FillTwoGroups()
-        Dim path As String = TempFile(button & "." & extension)
+        Dim path As String = TempFile(button & "&." & extension)
         Assert.Equal({"恭喜，文件保存完毕！" & vbLf & "保存目录为：" & path}, Run(Sub() Click(button), path))
-        Assert.Equal(expected, Placemarks(path).Distinct())
+        Assert.Equal(expected, Placemarks(path))
+        Assert.Equal(button <> "Button7" And button <> "Button11", Main.SaveFileDialog1.Filter.Contains("gpx"))
     End Sub
 
     <Fact>
