@@ -67,12 +67,12 @@ Module 模块3_gpx文件
             clt2.Add("</gpx>")
 
             If WriteUTF8FileClt(clt2, sRouteName, True) = True Then
-                MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & sRouteName, 64, "成功")
+                MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & sRouteName, MsgBoxStyle.Information, "成功")
             Else
-                MsgBox("糟糕，文件保存失败，请仔细检查原始数据是否符合要求！", 64, "失败")
+                MsgBox("糟糕，文件保存失败，请仔细检查原始数据是否符合要求！", MsgBoxStyle.Information, "失败")
             End If
         Catch ex As Exception
-            MsgBox("系统在执行POINT_GPX()函数时出现错误，原因如下：" & vbCrLf & ex.Message, 48, "错误")
+            MsgBox("系统在执行POINT_GPX()函数时出现错误，原因如下：" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "错误")
         End Try
     End Sub
 
@@ -107,10 +107,10 @@ Module 模块3_gpx文件
             ' The count is checked before CutLine, so fewer than two points may remain after
             ' cutting.
             If clt1.Count = 1 Then
-                MsgBox("单点无法连接成线！", 64, "错误")
+                MsgBox("单点无法连接成线！", MsgBoxStyle.Information, "错误")
                 Exit Sub
             ElseIf clt1.Count = 0 Then
-                MsgBox("无数据！", 64, "错误")
+                MsgBox("无数据！", MsgBoxStyle.Information, "错误")
                 Exit Sub
             End If
 
@@ -174,12 +174,12 @@ Module 模块3_gpx文件
             clt3.Add("</gpx>")
 
             If WriteUTF8FileClt(clt3, sRouteName, True) = True Then
-                MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & sRouteName, 64, "成功")
+                MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & sRouteName, MsgBoxStyle.Information, "成功")
             Else
-                MsgBox("糟糕，文件保存失败，请仔细检查原始数据是否符合要求！", 64, "失败")
+                MsgBox("糟糕，文件保存失败，请仔细检查原始数据是否符合要求！", MsgBoxStyle.Information, "失败")
             End If
         Catch ex As Exception
-            MsgBox("系统在执行ROUTE_GPX()函数时出现错误，原因如下：" & vbCrLf & ex.Message, 48, "错误")
+            MsgBox("系统在执行ROUTE_GPX()函数时出现错误，原因如下：" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "错误")
         End Try
     End Sub
 
