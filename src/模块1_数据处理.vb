@@ -287,8 +287,8 @@ Module 模块1_数据处理
                 Exit Function
             End If
             Dim gc As GroupCollection = Regex.Match(str0, Const_strLatitude).Groups
-            str3 = gc.Item(1).Value.ToString '度
-            str4 = gc.Item(2).Value.ToString   ' 分秒
+            str3 = gc.Item(1).Value '度
+            str4 = gc.Item(2).Value   ' 分秒
             str5 = String.Format("{0:000.0000}", CDbl(str0))
             '分和秒是为空的情况下如果分和秒都是小于60的就就行
             If Not str4 = "" Then
@@ -327,14 +327,14 @@ Module 模块1_数据处理
             '度分秒匹配
             If Regex.IsMatch(str0, Const_strDFMS5) = True Then
                 Dim gc As GroupCollection = Regex.Match(str0, Const_strDFMS5).Groups
-                str1 = gc.Item(1).Value.ToString  '度
-                str2 = gc.Item(2).Value.ToString   ' 分
-                str3 = gc.Item(3).Value.ToString   ' 秒
-                str4 = gc.Item(4).Value.ToString   ' 秒
+                str1 = gc.Item(1).Value  '符号
+                str2 = gc.Item(2).Value   ' 度
+                str3 = gc.Item(3).Value   ' 分
+                str4 = gc.Item(4).Value   ' 秒
                 If str1 = "-" Then
-                    RegNum = (-1) * (Math.Abs(CDbl(str2)) + CDbl(CDbl(str3) / 60) + (CDbl(str4) / 3600))
+                    RegNum = (-1) * (Math.Abs(CDbl(str2)) + CDbl(str3) / 60 + (CDbl(str4) / 3600))
                 Else
-                    RegNum = CDbl(str2) + CDbl(CDbl(str3) / 60) + (CDbl(str4) / 3600)
+                    RegNum = CDbl(str2) + CDbl(str3) / 60 + (CDbl(str4) / 3600)
                 End If
                 Bl = True
             End If
@@ -342,7 +342,7 @@ Module 模块1_数据处理
             If Bl = False Then
                 If Regex.IsMatch(str0, Const_strDStr) Then
                     Dim gc As GroupCollection = Regex.Match(str0, Const_strDStr).Groups
-                    str1 = gc.Item(1).Value.ToString '度
+                    str1 = gc.Item(1).Value '度
                     RegNum = CDbl(str1)
                     Bl = True
                 End If
@@ -351,7 +351,7 @@ Module 模块1_数据处理
             If Bl = False Then
                 If Regex.IsMatch(str0, Const_strDStr1) Then
                     Dim gc As GroupCollection = Regex.Match(str0, Const_strDStr1).Groups
-                    str1 = gc.Item(1).Value.ToString '度
+                    str1 = gc.Item(1).Value '度
                     RegNum = CDbl(str1)
                     Bl = True
                 End If
@@ -360,14 +360,14 @@ Module 模块1_数据处理
             If Bl = False Then
                 If Regex.IsMatch(str0, Const_strDStrnum) = True Then
                     Dim gc As GroupCollection = Regex.Match(str0, Const_strDStrnum).Groups
-                    str1 = gc.Item(1).Value.ToString '度
-                    str2 = gc.Item(2).Value.ToString   ' 分
-                    str3 = gc.Item(3).Value.ToString
+                    str1 = gc.Item(1).Value '符号
+                    str2 = gc.Item(2).Value   ' 整数部分
+                    str3 = gc.Item(3).Value   ' 小数部分
                     If str2 = "" Then str2 = "0"
                     ' The sign is captured apart from the digits so "-.5" gives -0.5; a missing
                     ' integer part is treated as 0.
                     If str1 = "-" Then
-                        RegNum = (-1) * CDbl((CDbl(str2) + CDbl("." + str3)))
+                        RegNum = (-1) * (CDbl(str2) + CDbl("." + str3))
                     Else
                         RegNum = CDbl(str2) + CDbl("." + str3)
                     End If
@@ -379,10 +379,10 @@ Module 模块1_数据处理
 
                 If Regex.IsMatch(str0, Const_strLatitude) = True Then
                     Dim gc As GroupCollection = Regex.Match(str0, Const_strLatitude).Groups
-                    str1 = gc.Item(1).Value.ToString '度
-                    str2 = gc.Item(2).Value.ToString   ' 分
-                    str3 = gc.Item(3).Value.ToString
-                    str4 = gc.Item(4).Value.ToString   ' N or E
+                    str1 = gc.Item(1).Value '度
+                    str2 = gc.Item(2).Value   ' 分
+                    str3 = gc.Item(3).Value
+                    str4 = gc.Item(4).Value   ' N or E
                     ' Only S and W negate the value, e.g. "39:54:30N" gives 39 + 54/60 + 30/3600 ≈
                     ' 39.9083.
                     If str4 <> "S" And str4 <> "W" Then

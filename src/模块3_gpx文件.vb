@@ -32,7 +32,7 @@ Module 模块3_gpx文件
 
             ' For clampToGround or clampToSeaFloor no <ele> is written at all; any other setting
             ' writes the offset elevation.
-            HaveSeaHeight = (IIf(UserSetting.SeaHeightComboEng = "clampToGround" Or UserSetting.SeaHeightComboEng = "clampToSeaFloor", True, False))
+            HaveSeaHeight = (UserSetting.SeaHeightComboEng = "clampToGround" Or UserSetting.SeaHeightComboEng = "clampToSeaFloor")
 
             head = "<gpx xmlns=""http://www.topografix.com/GPX/1/1"" creator=""MapSource 6.5"" version=""1.1"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"""
             foot = " xsi:schemaLocation=""http://www.topografix.com/GPX/1/1 http://www.topografix.com/GPX/1/1/gpx.xsd"">"
@@ -135,7 +135,7 @@ Module 模块3_gpx文件
                 End If
             Next
 
-            HaveSeaHeight = (IIf(UserSetting.SeaHeightComboEng = "clampToGround" Or UserSetting.SeaHeightComboEng = "clampToSeaFloor", True, False))
+            HaveSeaHeight = (UserSetting.SeaHeightComboEng = "clampToGround" Or UserSetting.SeaHeightComboEng = "clampToSeaFloor")
 
             head = "<gpx xmlns=""http://www.topografix.com/GPX/1/1"" creator=""MapSource 6.5"" version=""1.1"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"""
             foot = " xsi:schemaLocation=""http://www.topografix.com/GPX/1/1 http://www.topografix.com/GPX/1/1/gpx.xsd"">"
