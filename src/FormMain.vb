@@ -173,7 +173,6 @@ Public Class FormMain
 
     '加载到DataGrid控件
     Public Shared Function GetExcelToDataTableBySheet(ByVal FileFullPath As String) As DataTable
-        Dim mydataTable As DataTable
         Dim strConBuilder As New System.Data.OleDb.OleDbConnectionStringBuilder
         strConBuilder.Provider = "Microsoft.Jet.OLEDB.4.0"
         strConBuilder.DataSource = FileFullPath
@@ -202,8 +201,7 @@ Public Class FormMain
             Dim myCommand As New System.Data.OleDb.OleDbDataAdapter(strCom, strCon)
             myCommand.Fill(ds, "Rwb")
             myConn.Close()
-            mydataTable = ds.Tables(0)
-            Return mydataTable
+            Return ds.Tables(0)
         Catch ex As Exception
             myConn.Close()  '出错时也关闭连接
             MsgBox("系统在执行SetDataGridView()函数时出现错误，原因如下：" + ControlChars.CrLf + ex.Message, MsgBoxStyle.Exclamation, "错误")

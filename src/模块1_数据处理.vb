@@ -64,10 +64,9 @@ Module 模块1_数据处理
                 End If
             End With
             '1.检查数据
-            Dim bl, CheckDateType As Boolean
+            Dim bl As Boolean
             Dim zb As New zb_old
             bl = True
-            CheckDateType = True
             With FormMain.DataGridView1
                 For i = 0 To .RowCount - 1
                     If CheckData(.Rows(i).Cells(0).FormattedValue, .Rows(i).Cells(1).FormattedValue, .Rows(i).Cells(2).FormattedValue) = False Then
@@ -160,7 +159,7 @@ Module 模块1_数据处理
     '格式化数据
     Public Function FormatData(ByVal clt1 As Collection) As Collection
         Try
-            Dim clt2, clt3, clt4 As New Collection
+            Dim clt2, clt3 As New Collection
             Dim bl As Boolean
             bl = GeoData(clt1)
             Dim i As Integer

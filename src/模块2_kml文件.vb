@@ -26,7 +26,7 @@ Module 模块2_kml文件
         Dim clt2 As New Collection      '存放筛选后的数据
         Dim clt3 As New Collection      '存放编码后的数据
         Dim strNormalPic, strActivePic As String   '增加点的图片处理
-        Dim strSealevel, strOrderSL As String
+        Dim strOrderSL As String
         '读取xml中的数据设置
         '模板类
         Dim SettingUser As New UserSetting
@@ -173,14 +173,12 @@ Module 模块2_kml文件
         ' line. pBH 2 closes each blank-separated group back to its first row. Any other value
         ' keeps the groups as given.
         Dim SettingUser As New UserSetting          '模板
-        Dim htList As New htAddress                  '读取实体模板
         Dim clt2 As New Collection      '存放筛选后的数据
         Dim clt3 As New Collection      '存放头尾相连后的数据
         Dim clt4 As New Collection      '存放编码后的数据
         Dim ht0 As htAddress                   '存放单个值
         Dim strRouteNumber, SettingFile As String
         Dim ii As Integer
-        Dim strSealevel, strOrderSL As String
 
         Try
 
@@ -310,7 +308,6 @@ Module 模块2_kml文件
         ' Writes one Polygon per group, using the same pBH modes as ROUTE_KML. Placemarks are
         ' named Area1, Area2 and so on in group order.
         Dim SettingUser As New UserSetting      '模板
-        Dim htRange As New htAddress
         Dim clt2 As New Collection      '存放筛选后的数据
         Dim clt3 As New Collection      '存放头尾相连后的数据
         Dim clt4 As New Collection      '存放编码后的数据
@@ -478,7 +475,6 @@ Module 模块2_kml文件
         Dim strRangeNumber As String
         Dim ii, jj As Integer
         Dim strNormalPic, strActivePic As String   '增加点的图片处理
-        Dim strSealevel As String
         Dim strOrderSL As String
         Dim SettingFile As String
         Dim myytCollection1, myytCollection2 As zb_old
@@ -788,7 +784,7 @@ Module 模块2_kml文件
         Dim clt2 As New Collection      '存放筛选后的数据
         Dim clt3 As New Collection      '存放筛选后的数据
         Dim ht0 As htAddress
-        Dim ii, jj, nCount As Integer
+        Dim ii, jj As Integer
         Dim mytCollection1, mytCollection2, mytCollectionNull As New zb_old
 
         Try
@@ -799,7 +795,6 @@ Module 模块2_kml文件
             mytCollectionNull.longitude = ""
             mytCollectionNull.elevation = ""
             mytCollectionNull.description = ""
-            nCount = 0
 
             For ii = 1 To clt2.Count
                 ht0 = clt2.Item(ii)

@@ -3,7 +3,6 @@ Module 模块4_读取kml和gpx
     '获取kml数据集合,只提取name、description、coord本文格式
     Public Function GetKmlCollection(ByVal path As String) As Collection
 
-        Dim clt As New Collection
         Dim cltKml As New Collection
         Dim xmlDocument As New Xml.XmlDocument
         Dim xmlReaderSettings As New Xml.XmlReaderSettings
@@ -93,7 +92,6 @@ Module 模块4_读取kml和gpx
 
     '获取Gpx数据集合，只提取name、description、坐标、高度项目
     Public Function GetGpxCollection(ByVal path As String) As Collection
-        Dim clt As New Collection
         Dim cltGpx As New Collection
         Dim xmlDocument As New Xml.XmlDocument
         Dim xmlReaderSettings As New Xml.XmlReaderSettings

@@ -117,9 +117,7 @@ Module 模块6_设置点线
     ''' </summary>
     Function ChangeOrder(ByVal str1 As String) As String
 
-        Dim str2 As String
-        str2 = Mid(str1, 5, 2) + Mid(str1, 3, 2) + Mid(str1, 1, 2)
-        ChangeOrder = str2
+        ChangeOrder = Mid(str1, 5, 2) + Mid(str1, 3, 2) + Mid(str1, 1, 2)
 
     End Function
     ''' <summary>

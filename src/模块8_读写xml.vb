@@ -119,7 +119,6 @@ Module 模块8_读写xml
             domDoc.XmlResolver = Nothing
             domDoc.Load(XmlAddress)
             Dim root As XmlElement = domDoc.DocumentElement
-            Dim xnlr As XmlNode = root.FirstChild
             Dim xnl As XmlNode
             Dim xnodelist As XmlNodeList = domDoc.DocumentElement.SelectNodes(".//url")
             For Each xnl In xnodelist
