@@ -249,7 +249,7 @@ Module 模块1_数据处理
                 If zb.latitude <> "" And zb.longitude <> "" Then
                     ' Every filled coordinate must fit the mining format before the user is asked;
                     ' a single non-matching row sends all data down the ordinary path.
-                    If LenGeoDate(zb.latitude) = False Or LenGeoDate(zb.longitude) = False Then
+                    If LenGeoData(zb.latitude) = False Or LenGeoData(zb.longitude) = False Then
                         bl1 = False
                     End If
                 End If
@@ -272,7 +272,7 @@ Module 模块1_数据处理
         End Try
     End Function
     '匹配数据是否符合矿界要求的坐标格式
-    Public Function LenGeoDate(ByVal str0 As String) As Boolean
+    Public Function LenGeoData(ByVal str0 As String) As Boolean
         Dim str3, str4, str5 As String
         '度分秒秒显示正则表达式
         Const Const_strLatitude As String = "^(-?\d{1,3})\.?(\d{1,4})?$"
@@ -280,9 +280,9 @@ Module 模块1_数据处理
         str4 = Nothing
         str5 = Nothing
         Try
-            LenGeoDate = True
+            LenGeoData = True
             If Regex.IsMatch(str0, Const_strLatitude) = False Then
-                LenGeoDate = False
+                LenGeoData = False
                 Exit Function
             End If
             Dim gc As GroupCollection = Regex.Match(str0, Const_strLatitude).Groups
@@ -294,9 +294,9 @@ Module 模块1_数据处理
                 ' The value is padded to 000.0000, so the two digits after the dot are minutes and
                 ' the last two are seconds, e.g. "39.5961" gives 59 and 61 and fails; 60 still
                 ' passes, and "39.5" reads as 50 minutes.
-                If CLng(Mid(str5, InStr(str5, ".") + 1, 2)) > 60 Or CLng(Right(str5, 2)) > 60 Then LenGeoDate = False
+                If CLng(Mid(str5, InStr(str5, ".") + 1, 2)) > 60 Or CLng(Right(str5, 2)) > 60 Then LenGeoData = False
             Else
-                LenGeoDate = True
+                LenGeoData = True
             End If
         Catch ex As Exception
             MsgBox("系统在执行SetDataGridView()函数时出现错误，原因如下：" + vbCrLf + ex.Message, MsgBoxStyle.Exclamation, "错误")

@@ -249,11 +249,11 @@ Module 模块4_读取kml和gpx
 
     'Excel转Csv的数据存储与读取
     Public Sub DataGridDataSaveAs()
-        Dim cltKml As New Collection
+        Dim cltGrid As New Collection
         Dim clt As New Collection
         Dim i As Integer         'DataGrid的行
         Dim path As String       '保存目录
-        Dim aaa As zb_old = Nothing
+        Dim zb As zb_old = Nothing
         Dim checkSuccess As Boolean
         Dim NotNullFirst As Boolean
         Try
@@ -297,41 +297,41 @@ Module 模块4_读取kml和gpx
                 For i = 0 To .RowCount - 1
                     ' An empty cell is stored as "" and is never read through Value.
                     If .Rows(i).Cells(0).FormattedValue <> "" Then
-                        aaa.number = .Rows(i).Cells(0).Value.ToString
+                        zb.number = .Rows(i).Cells(0).Value.ToString
                     Else
-                        aaa.number = ""
+                        zb.number = ""
                     End If
                     If .Rows(i).Cells(1).FormattedValue <> "" Then
-                        aaa.latitude = .Rows(i).Cells(1).Value.ToString
+                        zb.latitude = .Rows(i).Cells(1).Value.ToString
                     Else
-                        aaa.latitude = ""
+                        zb.latitude = ""
                     End If
                     If .Rows(i).Cells(2).FormattedValue <> "" Then
-                        aaa.longitude = .Rows(i).Cells(2).Value.ToString
+                        zb.longitude = .Rows(i).Cells(2).Value.ToString
                     Else
-                        aaa.longitude = ""
+                        zb.longitude = ""
                     End If
                     If .Rows(i).Cells(3).FormattedValue <> "" Then
-                        aaa.elevation = .Rows(i).Cells(3).Value.ToString
+                        zb.elevation = .Rows(i).Cells(3).Value.ToString
                     Else
-                        aaa.elevation = ""
+                        zb.elevation = ""
                     End If
                     If .Rows(i).Cells(4).FormattedValue <> "" Then
-                        aaa.description = .Rows(i).Cells(4).Value.ToString
+                        zb.description = .Rows(i).Cells(4).Value.ToString
                     Else
-                        aaa.description = ""
+                        zb.description = ""
                     End If
                     ' The row index is the key, so each key is unique within the collection.
-                    cltKml.Add(aaa, i)
-                    aaa = Nothing
+                    cltGrid.Add(zb, i)
+                    zb = Nothing
                 Next
             End With
             '保存文件为utf-8编码
-            For Each aa As zb_old In cltKml
+            For Each zbRow As zb_old In cltGrid
                 ' Fields follow the grid columns; CsvString quotes a field holding a comma, quote or
                 ' line break. Example: P1, 30.5, 114.3 with empty elevation and description gives
                 ' "P1,30.5,114.3,,". An all-empty row gives ",,,," and keeps the grouping.
-                clt.Add(String.Concat(CsvString(aa.number), ",", CsvString(aa.latitude), ",", CsvString(aa.longitude), ",", CsvString(aa.elevation), ",", CsvString(aa.description)))
+                clt.Add(String.Concat(CsvString(zbRow.number), ",", CsvString(zbRow.latitude), ",", CsvString(zbRow.longitude), ",", CsvString(zbRow.elevation), ",", CsvString(zbRow.description)))
             Next
             If WriteUTF8FileClt(clt, path, True) Then
                 MsgBox("恭喜，文件保存完毕！" & vbLf & "保存目录为：" & path, MsgBoxStyle.Information, "成功")

@@ -125,7 +125,7 @@ Module 模块6_设置点线
     ''' to 116 select a fixed icon; any other number leaves the result as "sys".
     ''' </summary>
     Function PointWebStr(ByVal str1 As String) As String  '返回点图标所在的网络地址
-        Dim ColColor As New Collection
+        Dim ColIco As New Collection
         Dim selfips, selfipg, selfipl, selfipp, selfipu, selfipr, selfipw, selfipy As String      '网络默认的8个地址
         Dim svgipsA, svgipsB, svgipsC, svgipsD, svgipsbblu, svgipsbgrn, svgipsbltblu, svgipsbpink As String '网络默认的8个字母地址
         selfips = "http://maps.google.com/mapfiles/kml/pushpin/blue-pushpin.png"
@@ -187,8 +187,8 @@ Module 模块6_设置点线
         Else
             ' Other kinds use the number as a 1-based index into the user icon list, which is
             ' pruned of missing files on every read, so indices can shift.
-            ColColor = ReadIcoAddressFromXml()
-            type = ColColor(CInt(typenum))
+            ColIco = ReadIcoAddressFromXml()
+            type = ColIco(CInt(typenum))
         End If
 
         PointWebStr = type
